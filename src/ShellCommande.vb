@@ -213,7 +213,7 @@ Public Class ShellCommande
             Case typeofexec.youtubedl
                 wtrace(s)
                 If System.Text.RegularExpressions.Regex.IsMatch(s, "Destination:") Then
-                    Dim rx As New System.Text.RegularExpressions.Regex("Destination:")
+                    Dim rx As New System.Text.RegularExpressions.Regex("Destination:\s*")
                     Dim in_item() As String = rx.Split(s)
                     If in_item.Count > 0 Then
                         tt = in_item(1)

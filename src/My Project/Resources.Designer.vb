@@ -1,0 +1,24 @@
+Namespace My.Resources
+
+    <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("ConvYT.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property zoom_refresh() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("zoom_refresh"), System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace
