@@ -48,8 +48,8 @@ Module Module1
         If Environment.OSVersion.Platform = PlatformID.Win32NT Then nom &= ".exe"
         Dim dossiers As New List(Of String) From {Windows.Forms.Application.StartupPath}
         dossiers.AddRange(Environment.GetEnvironmentVariable("PATH").Split(Path.PathSeparator))
-        For Each dossier In dossiers
-            If File.Exists(Path.Combine(dossier, nom)) Then Return Path.Combine(dossier, nom)
+        For Each chemin In dossiers.Select(Function(dossier) Path.Combine(dossier, nom))
+            If File.Exists(chemin) Then Return chemin
         Next
         Return nom
     End Function
