@@ -137,13 +137,19 @@ Public Class Form1
 
         Dim sr As StreamReader = p.StandardOutput
         Dim serr As StreamReader = p.StandardError
+        ' Read at the same time as the output, so a full error pipe cannot block the downloader.
+        serr.ReadToEndAsync()
 
 
         ' ReadToEnd blocks the UI thread until the downloader closes its output; Kill only applies
         ' if it is still running after that.
         Dim resultatcmd = sr.ReadToEnd()
         If Not p.HasExited Then
-            p.Kill()
+            Try
+                p.Kill()
+            Catch ex As Exception
+                ' It ended between HasExited and Kill.
+            End Try
         End If
         serr.Close()
         sr.Close()
@@ -155,10 +161,12 @@ Public Class Form1
         For Each elemet In tmp_resultatcmd
             wtrace(elemet)
             ' Only lines starting with one to three digits count as format rows. Each row is split
-            ' on runs of 2 to 10 whitespace characters and must give at least four fields.
+            ' on runs of 2 to 10 whitespace characters and must give at least four fields; others are
+            ' skipped.
             If Regex.IsMatch(elemet, "^[0-9]{1,3}") Then
                 Dim separateur As New System.Text.RegularExpressions.Regex("\s{2,10}")
                 Dim divideligne() As String = separateur.Split(elemet)
+                If divideligne.Count < 4 Then Continue For
                 Dim seconditem As New ListViewItem
                 seconditem.Text = divideligne(0)
                 seconditem.Tag = divideligne(0)
@@ -298,11 +306,17 @@ Public Class Form1
 
         Dim sr As StreamReader = p.StandardOutput
         Dim serr As StreamReader = p.StandardError
+        ' Read at the same time as the output, so a full error pipe cannot block the downloader.
+        serr.ReadToEndAsync()
 
 
         Dim resultatcmd = sr.ReadToEnd()
         If Not p.HasExited Then
-            p.Kill()
+            Try
+                p.Kill()
+            Catch ex As Exception
+                ' It ended between HasExited and Kill.
+            End Try
         End If
         serr.Close()
         sr.Close()

@@ -36,11 +36,11 @@ Public Class ShellCommande
 
     Public tofexec As typeofexec
     ''' <summary>
-    ''' Shared, so every instance writes to the controls bound by the most recent run call.
+    ''' The controls bound by this instance's run call.
     ''' </summary>
-    Private Shared outputBlock
-    Private Shared traceblock
-    Private Shared infoBlock
+    Private outputBlock
+    Private traceblock
+    Private infoBlock
     Private t As Threading.Thread = New Threading.Thread(AddressOf mythread)
 
     ''' <summary>
@@ -126,6 +126,7 @@ Public Class ShellCommande
                 RemoveHandler p.OutputDataReceived, AddressOf SortieProcessus
             Case Else
         End Select
+        p.Close()
         p = Nothing
     End Sub
 
@@ -134,16 +135,14 @@ Public Class ShellCommande
         Try
             ' Empty lines are skipped. A null Data marks the end of the stream.
             If Not String.IsNullOrEmpty(outLine.Data) Then
-                ' Runs SetText on the UI thread that owns outputBlock, and waits until it returns.
-                outputBlock.Invoke(New SetTextHandler(AddressOf SetText), outLine.Data)
+                ' Runs SetText on the UI thread that owns outputBlock (for a tool strip item, its
+                ' strip), and waits until it returns.
+                Call If(TypeOf outputBlock Is ToolStripItem, outputBlock.Owner, outputBlock).Invoke(New SetTextHandler(AddressOf SetText), outLine.Data)
             End If
             SyncLock accesslock
                 If endthread Then
-                    ' Kills every process named "ffmpeg" on the machine, whatever tofexec is, not
-                    ' just the process started by this instance.
-                    For Each p As Process In Process.GetProcessesByName("ffmpeg")
-                        p.Kill()
-                    Next
+                    ' Kills the process started by this instance, whatever tofexec is.
+                    sendingProcess.Kill()
                 End If
             End SyncLock
         Catch
@@ -172,7 +171,7 @@ Public Class ShellCommande
             Case typeofexec.dgindex
                 If IsNumeric(s.Trim()) Then
                     tt = tt & " " & String.Format("{0}%", s.Trim())
-                    pos_en_s = Val(s.Trim())
+                    pos_en_s = Val(s.Trim()) / 100
                 End If
             Case typeofexec.eac3to
                 'eac3to
@@ -231,9 +230,9 @@ Public Class ShellCommande
                     End If
 
                 ElseIf System.Text.RegularExpressions.Regex.IsMatch(s, "\[download\]") Then
-                    ' The dot matches any character. "[download]  45.3% of ..." splits so that
-                    ' in_item(1) is "45", giving 0.45.
-                    Dim rx As New System.Text.RegularExpressions.Regex("([0-9]{1,3}).([0-9]{1,3})")
+                    ' The whole part of the percentage: "[download]  45.3% of ..." and "[download] 100%
+                    ' of ..." split so that in_item(1) is "45" or "100", giving 0.45 or 1.
+                    Dim rx As New System.Text.RegularExpressions.Regex("([0-9]{1,3})(\.[0-9]{1,3})?%")
                     Dim in_item() As String = rx.Split(s)
 
                     Try
@@ -271,9 +270,9 @@ Public Class ShellCommande
 
                     Dim temps_frame As Double = (Val(s_temps_frame(0)) * 60 * 60) + (Val(s_temps_frame(1)) * 60) + Val(s_temps_frame(2))
                     Try
-                        ' Only the displayed text is capped at 100%. pos_en_s keeps the raw ratio.
+                        ' The text and pos_en_s are both capped at 100%.
                         tt = tt & " [" & IIf((temps_frame / duree) > 1, Format(1, "0.00%"), Format((temps_frame / duree), "0.00%")).ToString & "]"
-                        pos_en_s = (temps_frame / duree)
+                        pos_en_s = Math.Min(temps_frame / duree, 1)
                     Catch ex As Exception
                     End Try
                 End If
@@ -287,7 +286,7 @@ Public Class ShellCommande
                     Dim temps_frame As Double = (Val(s_temps_frame(0)) * 60 * 60) + (Val(s_temps_frame(1)) * 60) + Val(s_temps_frame(2))
                     Try
                         tt = tt & " [" & IIf((temps_frame / duree) > 1, Format(1, "0.00%"), Format((temps_frame / duree), "0.00%")).ToString & "]"
-                        pos_en_s = (temps_frame / duree)
+                        pos_en_s = Math.Min(temps_frame / duree, 1)
                     Catch ex As Exception
                     End Try
                 End If

@@ -20,6 +20,11 @@ Public Class Form1Tests
             Dim lignes = Controle(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem)
             Assert.Equal({"140", "137", "18"}, lignes.Select(Function(l) CStr(l.Tag)))
             Assert.Equal({"140", "m4a", "audio only", "DASH audio,"}, lignes.First().SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+            ' A page whose only format row has three fields, "240p  mp4  240p", lists nothing.
+            Controle(Of TextBox)(f, "TextBox1").Text = Site.Replace("clip.mpd", "clip.html")
+            Controle(Of Button)(f, "Button2").PerformClick()
+            Assert.Empty(lignes)
+            Assert.True(Controle(Of Button)(f, "Button2").Enabled)
         Finally
             Fermer(f)
         End Try
@@ -36,6 +41,9 @@ Public Class Form1Tests
             Touches(f, "ctrl+d")
             Assert.Equal({"clip137137_-_320x240_DASH_video.mp4", "clip140140_-_audio_only_DASH_audio.m4a"}, Fichiers(videos))
             Assert.Equal(Path.Combine(videos, "clip137137_-_320x240_DASH_video.mp4"), Etat(f).Text)
+            ' The last progress line, "[download] 100% of ...", leaves the bar full.
+            f.getVideo(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()), Site, "140")
+            Assert.Equal(100, Controle(Of ProgressBar)(f, "ProgressBar1").Value)
         Finally
             Fermer(f)
         End Try
