@@ -67,27 +67,27 @@ Public Class Form1
         If (FolderDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
             Me.Cursor = Cursors.WaitCursor
 
-            Dim liste_elemete As New List(Of String)
+            Dim liste_formats As New List(Of String)
 
             For Each itm As ListViewItem In ListView1.Items
                 If itm.Checked = True Then
                     wtrace(itm.Text)
                     ' Tag holds the format id set when the list was filled.
-                    liste_elemete.Add(itm.Tag)
+                    liste_formats.Add(itm.Tag)
                 End If
             Next
 
-            Dim titre As String = String.Join(",", liste_elemete)
+            Dim formats As String = String.Join(",", liste_formats)
 
             formActivate(False)
 
 
             ' Count is the length of the joined text, so it is zero only when nothing is checked;
             ' then "best" is requested. Checked ids 137 and 140 give "137,140".
-            If titre.Count = 0 Then
+            If formats.Count = 0 Then
                 getVideo(FolderDialog.SelectedPath, TextBox1.Text, "best", typeElement)
             Else
-                getVideo(FolderDialog.SelectedPath, TextBox1.Text, titre, typeElement)
+                getVideo(FolderDialog.SelectedPath, TextBox1.Text, formats, typeElement)
 
             End If
 
@@ -158,24 +158,24 @@ Public Class Form1
         Dim tmp_resultatcmd() As String = resultatcmd.Split(vbLf)
 
         ListView1.Items.Clear()
-        For Each elemet In tmp_resultatcmd
-            wtrace(elemet)
+        For Each ligne In tmp_resultatcmd
+            wtrace(ligne)
             ' Only lines starting with one to three digits count as format rows. Each row is split
             ' on runs of 2 to 10 whitespace characters and must give at least four fields; others are
             ' skipped.
-            If Regex.IsMatch(elemet, "^[0-9]{1,3}") Then
+            If Regex.IsMatch(ligne, "^[0-9]{1,3}") Then
                 Dim separateur As New System.Text.RegularExpressions.Regex("\s{2,10}")
-                Dim divideligne() As String = separateur.Split(elemet)
+                Dim divideligne() As String = separateur.Split(ligne)
                 If divideligne.Count < 4 Then Continue For
-                Dim seconditem As New ListViewItem
-                seconditem.Text = divideligne(0)
-                seconditem.Tag = divideligne(0)
-                With seconditem
+                Dim itm As New ListViewItem
+                itm.Text = divideligne(0)
+                itm.Tag = divideligne(0)
+                With itm
                     .SubItems.Add(divideligne(1))
                     .SubItems.Add(divideligne(2))
                     .SubItems.Add(divideligne(3))
                 End With
-                ListView1.Items.Add(seconditem)
+                ListView1.Items.Add(itm)
             End If
         Next
 
