@@ -50,33 +50,33 @@ Public Class ShellCommande
     ''' </summary>
     Public Sub run()
         If TypeOf out_form Is Label Then
-            outputBlock = CType(out_form, Label)
+            outputBlock = out_form
             outputBlock.Text = ""
         End If
         If TypeOf out_form Is ToolStripStatusLabel Then
-            outputBlock = CType(out_form, ToolStripStatusLabel)
+            outputBlock = out_form
             outputBlock.Text = ""
         End If
         If TypeOf info_form Is ToolStripStatusLabel Then
-            infoBlock = CType(info_form, ToolStripStatusLabel)
+            infoBlock = info_form
             infoBlock.Text = ""
         End If
         If TypeOf out_form Is ToolStripProgressBar Then
-            outputBlock = CType(out_form, ToolStripProgressBar)
+            outputBlock = out_form
             outputBlock.value = 0
             outputBlock.maximum = 100
         End If
         If TypeOf out_form Is ProgressBar Then
-            outputBlock = CType(out_form, ProgressBar)
+            outputBlock = out_form
             outputBlock.value = 0
             outputBlock.maximum = 100
         End If
         If TypeOf out_form Is RichTextBox Then
-            outputBlock = CType(out_form, RichTextBox)
+            outputBlock = out_form
         End If
         If trace_form IsNot Nothing Then
-            If TypeOf trace_form Is RichTextBox Then traceblock = CType(trace_form, RichTextBox)
-            If TypeOf trace_form Is Label Then traceblock = CType(trace_form, Label)
+            If TypeOf trace_form Is RichTextBox Then traceblock = trace_form
+            If TypeOf trace_form Is Label Then traceblock = trace_form
         End If
         keythreadexit = False
         t.Start()
